@@ -24,7 +24,7 @@ Public MustInherit Class ProgramTest
     End Sub
 
     Private Sub Clean()
-        For Each Name As String In {"config.txt", "log.txt", "wallpaperslist.txt"}
+        For Each Name As String In {"config.txt", "log.txt", "wallpaperslist.txt", "MyDailySpaceWallpaper-1.1.zip"}
             File.Delete(DAT_Path & Name)
         Next
         For Each Name As String In {"wallpapers", "windowsWallpaper"}
