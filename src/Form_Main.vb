@@ -24,6 +24,9 @@ Public Class Form_Main
     Dim PRV_File_Wallpaper_Height As Integer
 
     Private Sub Form_Main_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Application.Exit below raises this again for every open form; Mono does not guard that
+        ' call against re-entry, so the second pass must not call it again.
+        If (e.CloseReason = CloseReason.ApplicationExitCall) Then Exit Sub
         Me.Visible = False
         ' Hides the window but keeps pumping messages while the donate or update form is still
         ' open, unless exit was requested. Application.Exit then ends every form.
@@ -32,6 +35,7 @@ Public Class Form_Main
             Application.DoEvents()
         Loop
 
+        NotifyIcon_MDSW.Visible = False
         Application.Exit()
     End Sub
 
@@ -665,7 +669,7 @@ Public Class Form_Main
         Call Form_About.Show()
     End Sub
 
-    Private Sub NotifyIcon_MDSW_Click(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon_MDSW.Click
+    Private Sub NotifyIcon_MDSW_Click(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon_MDSW.MouseClick
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
             If (DAT_Command) Then
                 ' Stops the countdown once the user opens the window from the tray.

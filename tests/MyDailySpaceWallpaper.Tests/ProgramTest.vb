@@ -35,6 +35,7 @@ Public MustInherit Class ProgramTest
         WEB_Site_DATA = ""
         PRG_Exit = False
         DAT_Command = False
+        DAT_TIMER_Autoclose = 300
     End Sub
 
     ''' <summary>
