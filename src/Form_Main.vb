@@ -22,6 +22,7 @@ Public Class Form_Main
     Dim PRV_File_Wallpaper As String = ""
     Dim PRV_File_Wallpaper_Width As Integer
     Dim PRV_File_Wallpaper_Height As Integer
+    Dim PRV_Loaded As Boolean = False
 
     Private Sub Form_Main_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Application.Exit below raises this again for every open form; Mono does not guard that
@@ -42,6 +43,10 @@ Public Class Form_Main
     Private Sub Form_Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim CMD_Params As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
         Dim StopPrg As Boolean = False
+
+        ' Mono raises Load again, inside this one, when ShowInTaskbar below recreates the window.
+        If (PRV_Loaded) Then Exit Sub
+        PRV_Loaded = True
 
         Call Init_PRG_Data(Application.ExecutablePath & " /wallpaper")
 
@@ -159,6 +164,8 @@ Public Class Form_Main
             Me.Show()
         Else
             'hide form is waiting for command params
+            ' Manual, or Mono centres the form again after Load.
+            Me.StartPosition = FormStartPosition.Manual
             Me.Location = New Point(Me.Location.X, Screen.PrimaryScreen.Bounds.Height + 1)
             Me.ShowInTaskbar = False
             ' Any argument switches to command mode; only /wallpaper, trimmed and

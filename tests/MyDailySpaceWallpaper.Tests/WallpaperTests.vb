@@ -82,6 +82,7 @@ Public Class WallpaperTests
             RunUI(Sub()
                       Dim Main As Form_Main = StartMain("/wallpaper")
                       Assert.True(DAT_Command)
+                      Assert.True(Main.Top > Screen.PrimaryScreen.Bounds.Height)
                       Assert.True(File.Exists(DAT_Path & "windowsWallpaper\wallpaper.bmp"))
                       Assert.True(Main.Timer_Autoclose.Enabled)
                       Call CallPrivate(Main, "Timer_Autoclose_Tick", Nothing, EventArgs.Empty)
@@ -89,6 +90,8 @@ Public Class WallpaperTests
                       Call CallPrivate(Main.NotifyIcon_MDSW, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
                       Assert.False(Main.Timer_Autoclose.Enabled)
                   End Sub)
+            ' One run: Load is not raised again when the hidden window is recreated.
+            Assert.Single(Site.Seen(5).FindAll(Function(Line) Line.Contains("/wallpapers/")))
         End Using
     End Sub
 
