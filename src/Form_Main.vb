@@ -36,6 +36,7 @@ Public Class Form_Main
             Application.DoEvents()
         Loop
 
+        ' The tray icon goes first: under Mono, removing it while the forms are disposed fails.
         NotifyIcon_MDSW.Visible = False
         Application.Exit()
     End Sub
