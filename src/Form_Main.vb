@@ -659,6 +659,9 @@ Public Class Form_Main
 
         ' PRG_Exit also ends the countdown early.
         If (DAT_TIMER_Autoclose < 1) Or (PRG_Exit = True) Then
+            ' Mono leaves the hidden form without a window once ShowInTaskbar recreated it during
+            ' Load, and closes such a form with no FormClosing: the window is made again first.
+            If (Not Me.IsHandleCreated) Then Call Me.CreateHandle()
             Me.Close()
         End If
     End Sub

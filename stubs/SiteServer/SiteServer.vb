@@ -75,7 +75,8 @@ Module SiteServer
                 Dim RES_Head As Byte() = Encoding.ASCII.GetBytes("HTTP/1.1 " & RES_Status & vbCrLf & RES_Extra & _
                                                                  "Content-Type: application/octet-stream" & vbCrLf & _
                                                                  "Content-Length: " & RES_Body.Length & vbCrLf & _
-                                                                 "Connection: close" & vbCrLf & vbCrLf)
+                                                                 "Connection: close" & vbCrLf & _
+                                                                 "Proxy-Connection: close" & vbCrLf & vbCrLf)
                 NET_Stream.Write(RES_Head, 0, RES_Head.Length)
                 NET_Stream.Write(RES_Body, 0, RES_Body.Length)
                 Console.WriteLine(REQ_Line(0) & " " & REQ_Line(1) & " " & RES_Status.Split(" "c)(0))

@@ -95,4 +95,23 @@ Public Class WallpaperTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CommandLine_LastTickOfCountdown_ClosesTheProgram()
+        Using Site As New SiteStub()
+            Call Site.SaveAsProxy()
+            ' No new-version window: the program would wait for it to be closed.
+            Call Config_Save("checkUpdate", "N", "", False)
+            RunUI(Sub()
+                      Dim Main As Form_Main = StartMain("/wallpaper")
+                      Dim Closing As Boolean = False
+                      AddHandler Main.FormClosing, Sub() Closing = True
+                      DAT_TIMER_Autoclose = 1
+                      Call CallPrivate(Main, "Timer_Autoclose_Tick", Nothing, EventArgs.Empty)
+                      Assert.Equal("Autoclose in 0 seconds", Main.TSM_Autoclose.Text)
+                      Assert.True(Closing)
+                      Assert.False(Main.NotifyIcon_MDSW.Visible)
+                  End Sub)
+        End Using
+    End Sub
+
 End Class
