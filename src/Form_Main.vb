@@ -288,7 +288,7 @@ Public Class Form_Main
         O_Rand = New Random()
         ' Gives an index from 0 to Length - 1; with 542 entries that is 0 to 541. The empty-list
         ' check above keeps this from running on the single empty slot left by ReDim.
-        MDSW_Wallpaper = CInt(O_Rand.NextDouble() * (PRV_Wallpapers.Length - 1))
+        MDSW_Wallpaper = O_Rand.Next(PRV_Wallpapers.Length)
 
         'get wallpaper data
         RES_Bytes = Nothing

@@ -105,8 +105,8 @@ Module Module_Internet
         Dim MY_FILE() As Byte = Nothing
         Dim MY_FILE_EMPTY() As Byte = {0}
         Dim MY_Generator As New Random
-        Dim my_Reader As BinaryReader
-        Dim MY_Writer As BinaryWriter
+        Dim my_Reader As BinaryReader = Nothing
+        Dim MY_Writer As BinaryWriter = Nothing
         Dim MY_Bytes As Long = 0
         Dim MY_Percent As Double = 0
         Dim MY_Counter As Integer = 0
@@ -190,6 +190,10 @@ Module Module_Internet
             Dim my_Error As String = Replace(Ex.Message, PRG_APIKEY, "<APIKEY>")
             my_URL = Replace(my_URL, PRG_APIKEY, "<APIKEY>")
             Update_LOG("ERROR [WEB_Download] [" & my_Error & "]", False)
+            ' A read that fails partway leaves the response stream and the file open; both are
+            ' closed here so the file is not kept locked.
+            If my_Reader IsNot Nothing Then my_Reader.Close()
+            If MY_Writer IsNot Nothing Then MY_Writer.Close()
             If InStr(Ex.Message, "404") > 0 Then
                 WEB_Error_404 = True
                 If my_ShowError Then MessageBox.Show("Error [" & my_URL & "] not found (404)", PRG_Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
