@@ -4,10 +4,7 @@
 ''' </summary>
 Public Class Form_Donate_Freeware
 
-    ''' <summary>
-    ''' Runs on Me.Load, whatever the method name says.
-    ''' </summary>
-    Private Sub Form_Help_Load(sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Form_Donate_Freeware_Load(sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Replaces the designer title "Donate" with the program name prefix, e.g. "<PRG_Name> -
         ' Donate".
         Me.Text = Module_MDSW.PRG_Name + " - Donate"
