@@ -261,7 +261,7 @@ Public Class Form_Main
     Private Function Download_Wallpaper() As Boolean
         Dim RES_Bytes As Byte()
         Dim img_File As String
-        Dim img_Preview As String
+        Dim img_Size As String
         Dim img_Res As String = ""
         Dim O_Rand As Random
         Dim MDSW_Wallpaper As Integer
@@ -269,11 +269,9 @@ Public Class Form_Main
         Dim Img_Splitted() As String
         Dim wkArea_Width As Integer
         Dim img_Width As Integer
-        Dim img_Height As Integer
         Dim NewImg_Height As Integer
         Dim Res_Splitted() As String
-        Dim img_Resolution As Integer
-        Dim ex As Exception
+        Dim img_Height As Integer
 
 
         Call Refresh_Wallpapers_List()
@@ -297,8 +295,6 @@ Public Class Form_Main
         img_Res = ""
 
         'get screen resolution
-        img_Preview = ""
-        img_Width = Screen.PrimaryScreen.Bounds.Width
         MDSW_Wallpaper_Height = Screen.PrimaryScreen.Bounds.Height
 
         PRV_File_Wallpaper_Width = 0
@@ -306,27 +302,27 @@ Public Class Form_Main
 
         Try
             'get wallpaper from resolution
-            For Each img_Preview In Img_Splitted
-                Res_Splitted = img_Preview.Split("x"c)
+            For Each img_Size In Img_Splitted
+                Res_Splitted = img_Size.Split("x"c)
                 ' A non-numeric part, a value over Int16 range or an entry without "x" throws
                 ' here, and the Catch then takes the first entry with no size match.
-                img_Height = Convert.ToInt16(Res_Splitted(0))
-                img_Resolution = Convert.ToInt16(Res_Splitted(1))
+                img_Width = Convert.ToInt16(Res_Splitted(0))
+                img_Height = Convert.ToInt16(Res_Splitted(1))
 
-                ' With DAT_OnlyHiRes set, entries whose first number is below 1600 are skipped.
+                ' With DAT_OnlyHiRes set, entries narrower than 1600 are skipped.
                 If (((DAT_OnlyHiRes = True) And _
-                    (img_Height >= 1600)) Or _
+                    (img_Width >= 1600)) Or _
                     (DAT_OnlyHiRes = False)) Then
 
                     wkArea_Width = Screen.PrimaryScreen.WorkingArea.Width
                     ' Derives the height this entry would have when scaled to the working-area
                     ' width; for "1600x1200" and a width of 1280 that is Floor(1280 * 1200 / 1600)
                     ' = 960, so it matches only a screen 960 high.
-                    NewImg_Height = CInt(Math.Floor(wkArea_Width * img_Resolution / img_Height))
+                    NewImg_Height = CInt(Math.Floor(wkArea_Width * img_Height / img_Width))
                     If (NewImg_Height = MDSW_Wallpaper_Height) Then
                         PRV_File_Wallpaper_Width = wkArea_Width
                         PRV_File_Wallpaper_Height = NewImg_Height
-                        img_Res = img_Preview
+                        img_Res = img_Size
                         Exit For
                     End If
                 End If
@@ -339,7 +335,7 @@ Public Class Form_Main
                 ' throws here and the Catch falls back to entry 0.
                 img_Res = Img_Splitted(1)
             End If
-        Catch ex
+        Catch ex As Exception
             ' resolution doesn't exists in the list, get the first one.
             img_Res = Img_Splitted(0)
         End Try
