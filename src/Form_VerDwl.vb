@@ -26,7 +26,7 @@ Public Class Form_VerDwl
                 Form_Main.Close()
             End If
         Else
-            'overload --> WEB_Download(dwl_URL, save_Path, show_PBar, ByRef n_PBar, append_NewFile, wait_Download)
+            'overload --> WEB_Download(my_URL, my_SavePATH, my_UseFilenameUrl, ByRef my_ProgressBar, my_ShowError, my_StandardTimeout)
             Button_Dwl.Text = "Downloading..."
             ' Only a result that is not Nothing counts as success. Otherwise the text is reset so
             ' the user can try again.
@@ -34,7 +34,7 @@ Public Class Form_VerDwl
                 PRV_ZIP_Downloaded = True
                 ' 313 px runs from Button_Dwl's left edge at 8 to Button_Web's right edge at 321
                 ' (210 + 111), filling the hidden button's place.
-                Button_Dwl.Size = New Point(313, 23)
+                Button_Dwl.Size = New Size(313, 23)
                 Button_Web.Visible = False
                 Button_Dwl.Text = "Close program and open download folder"
                 Label_NewVer.Text = "ZIP saved in the program directory"

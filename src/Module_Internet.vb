@@ -24,15 +24,15 @@ Module Module_Internet
 
     Public Function WEB_Generate_StatsURL() As String
 
-        Dim extra As String = ""
+        Dim my_Mode As String = ""
 
-        If DAT_Command Then extra = "CL"
+        If DAT_Command Then my_Mode = "CL"
 
-        Dim extra2 As String = PRG_Name.Replace(" ", "") & extra & "_" & PRG_Version
+        Dim my_Source As String = PRG_Name.Replace(" ", "") & my_Mode & "_" & PRG_Version
 
-        If PRG_Donate Then extra2 &= ".D"
+        If PRG_Donate Then my_Source &= ".D"
 
-        Return WEB_Site_Stats & "?source=" & extra2
+        Return WEB_Site_Stats & "?source=" & my_Source
 
     End Function
 
@@ -79,7 +79,7 @@ Module Module_Internet
 
     End Function
 
-    Private Function WEB_SetProxy(ByRef my_WebClient As System.Net.WebRequest) As Boolean
+    Private Function WEB_SetProxy(ByRef my_WebRequest As System.Net.WebRequest) As Boolean
         Try
             Try
                 WEB_Proxy = New WebProxy
@@ -89,7 +89,7 @@ Module Module_Internet
                 Return False
             End Try
             WEB_Proxy.Credentials = New NetworkCredential(WEB_Proxy_Config.ProxyUser, WEB_Proxy_Config.ProxyPassword)
-            my_WebClient.Proxy = WEB_Proxy
+            my_WebRequest.Proxy = WEB_Proxy
             Application.DoEvents()
             Return True
         Catch Ex As Exception
@@ -104,7 +104,6 @@ Module Module_Internet
 
         Dim MY_FILE() As Byte = Nothing
         Dim MY_FILE_EMPTY() As Byte = {0}
-        Dim MY_Generator As New Random
         Dim my_Reader As BinaryReader = Nothing
         Dim MY_Writer As BinaryWriter = Nothing
         Dim MY_Bytes As Long = 0
@@ -162,7 +161,7 @@ Module Module_Internet
                     If my_ProgressBar IsNot Nothing Then
                         Try
                             MY_Bytes += MY_FILE.Length
-                            MY_Percent = Floor(CDbl(MY_Bytes * 100) / CDbl(my_Length))
+                            MY_Percent = Floor(MY_Bytes * 100 / my_Length)
                             If MY_Percent > 100 Then MY_Percent = 100
                             my_ProgressBar.Value = CInt(MY_Percent)
                         Catch Ex As Exception
@@ -210,7 +209,6 @@ Module Module_Internet
         Try
             'carica feed
             Dim MY_FILE As String = Nothing
-            Dim MY_Generator As New Random
             Dim my_WebClient As New WebClient
             Application.DoEvents()
             If WEB_Proxy_Config.ProxyAddress <> "" Then If Not WEB_SetProxy(my_WebClient) Then Return Nothing
