@@ -16,32 +16,32 @@ Module Module_Encrypter
     Function encryptStringToBytes_AES(ByVal plainText As String, ByVal my_Key As String, ByVal my_IV As String) As Byte()
 
         ' Key: 256 bit - IV: 128 bit
-        Dim KK() As Byte = System.Text.Encoding.Default.GetBytes(Left(my_Key & StrDup(32, "="), 32))
-        Dim VI() As Byte = System.Text.Encoding.Default.GetBytes(Left(my_IV & StrDup(16, "="), 16))
+        Dim KeyBytes() As Byte = System.Text.Encoding.Default.GetBytes(Left(my_Key & StrDup(32, "="), 32))
+        Dim IVBytes() As Byte = System.Text.Encoding.Default.GetBytes(Left(my_IV & StrDup(16, "="), 16))
 
         ' Check arguments.
         If plainText Is Nothing OrElse plainText.Length <= 0 Then
             ' Empty text is refused just like Nothing.
             Throw New ArgumentNullException("plainText")
         End If
-        If KK Is Nothing OrElse KK.Length <= 0 Then
+        If KeyBytes Is Nothing OrElse KeyBytes.Length <= 0 Then
             Throw New ArgumentNullException("Key")
         End If
-        If VI Is Nothing OrElse VI.Length <= 0 Then
+        If IVBytes Is Nothing OrElse IVBytes.Length <= 0 Then
             Throw New ArgumentNullException("IV")
         End If
 
-        Dim RJd As RijndaelManaged = Nothing
+        Dim rijAlg As RijndaelManaged = Nothing
         Dim msEncrypt As MemoryStream = Nothing
 
         Try
             ' Create a RijndaelManaged object with the specified key and IV.
-            RJd = New RijndaelManaged
-            RJd.Key = KK
-            RJd.IV = VI
+            rijAlg = New RijndaelManaged
+            rijAlg.Key = KeyBytes
+            rijAlg.IV = IVBytes
 
             ' Create an encryptor to perform the stream transform.
-            Dim encryptor As ICryptoTransform = RJd.CreateEncryptor(RJd.Key, RJd.IV)
+            Dim encryptor As ICryptoTransform = rijAlg.CreateEncryptor(rijAlg.Key, rijAlg.IV)
 
             ' Create the streams used for encryption.
             msEncrypt = New MemoryStream()
@@ -56,8 +56,8 @@ Module Module_Encrypter
 
         Finally
 
-            If Not RJd Is Nothing Then
-                RJd.Clear()
+            If Not rijAlg Is Nothing Then
+                rijAlg.Clear()
             End If
 
         End Try
@@ -70,33 +70,33 @@ Module Module_Encrypter
     Function decryptStringFromBytes_AES(ByVal cipherText() As Byte, ByVal my_Key As String, ByVal my_IV As String) As String
 
         ' Key: 256 bit - IV: 128 bit
-        Dim KK() As Byte = System.Text.Encoding.Default.GetBytes(Left(my_Key & StrDup(32, "="), 32))
-        Dim VI() As Byte = System.Text.Encoding.Default.GetBytes(Left(my_IV & StrDup(16, "="), 16))
+        Dim KeyBytes() As Byte = System.Text.Encoding.Default.GetBytes(Left(my_Key & StrDup(32, "="), 32))
+        Dim IVBytes() As Byte = System.Text.Encoding.Default.GetBytes(Left(my_IV & StrDup(16, "="), 16))
 
         ' Check arguments.
         If cipherText Is Nothing OrElse cipherText.Length <= 0 Then
             ' Nothing or an empty array throws here instead of returning "".
             Throw New ArgumentNullException("cipherText")
         End If
-        If KK Is Nothing OrElse KK.Length <= 0 Then
+        If KeyBytes Is Nothing OrElse KeyBytes.Length <= 0 Then
             Throw New ArgumentNullException("Key")
         End If
-        If VI Is Nothing OrElse VI.Length <= 0 Then
+        If IVBytes Is Nothing OrElse IVBytes.Length <= 0 Then
             Throw New ArgumentNullException("IV")
         End If
 
         ' Declare the RijndaelManaged object used to decrypt the AES algorithm.
-        Dim RJd As RijndaelManaged = Nothing
+        Dim rijAlg As RijndaelManaged = Nothing
         Dim plaintext As String = Nothing
 
         Try
             ' Create a RijndaelManaged object with the specified key and IV.
-            RJd = New RijndaelManaged
-            RJd.Key = KK
-            RJd.IV = VI
+            rijAlg = New RijndaelManaged
+            rijAlg.Key = KeyBytes
+            rijAlg.IV = IVBytes
 
             ' Create a decrytor to perform the stream transform.
-            Dim decryptor As ICryptoTransform = RJd.CreateDecryptor(RJd.Key, RJd.IV)
+            Dim decryptor As ICryptoTransform = rijAlg.CreateDecryptor(rijAlg.Key, rijAlg.IV)
 
             Using msDecrypt As New MemoryStream(cipherText)
                 Using csDecrypt As New CryptoStream(msDecrypt, decryptor, CryptoStreamMode.Read)
@@ -114,8 +114,8 @@ Module Module_Encrypter
             plaintext = "" '<--if private Key is NOT correct
         Finally
 
-            If Not RJd Is Nothing Then
-                RJd.Clear()
+            If Not rijAlg Is Nothing Then
+                rijAlg.Clear()
             End If
 
         End Try
