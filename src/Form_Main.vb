@@ -407,11 +407,11 @@ Public Class Form_Main
     ''' </summary>
     Private Function Refresh_Wallpapers_List() As Boolean
         Dim RES_Bytes As Byte()
-        Dim DAT_Total As String = ""
+        Dim DAT_LastUpdate As String = ""
         Dim AUX_StreamReader As StreamReader
         Dim Data() As String
         Dim i As Integer
-        Dim Data_List As String
+        Dim Data_Line As String
         Dim MDSW_Parse_Data_File As Boolean
 
         Dim DAT_CompareDownload As String = Now.Year & "-" & Strings.Right("0" & Now.Month, 2) & "-" & Strings.Right("0" & Now.Day, 2)
@@ -430,21 +430,21 @@ Public Class Form_Main
             'download wallpapers-upd file
             If (DEBUG_MODE) Then
                 'download from local server
-                DAT_Total = WEB_Get("http://localhost:1958/data/mdswallpaper-upd.txt", False)
+                DAT_LastUpdate = WEB_Get("http://localhost:1958/data/mdswallpaper-upd.txt", False)
             Else
                 'download from remote server
-                DAT_Total = WEB_Get(MDSW_WallpapersUPD, False)
+                DAT_LastUpdate = WEB_Get(MDSW_WallpapersUPD, False)
             End If
 
-            If (DAT_Total IsNot Nothing) Then
-                If (InStr(DAT_Total, "#last-upd:") > 0) Then
+            If (DAT_LastUpdate IsNot Nothing) Then
+                If (InStr(DAT_LastUpdate, "#last-upd:") > 0) Then
                     ' Keeps the text after the 10-character "#last-upd:" marker up to the next
                     ' "#", so "#last-upd:X#" gives "X".
-                    DAT_Total = Mid(DAT_Total, InStr(DAT_Total, "#last-upd:") + 10)
-                    DAT_Total = Strings.Left(DAT_Total, InStr(DAT_Total, "#") - 1)
+                    DAT_LastUpdate = Mid(DAT_LastUpdate, InStr(DAT_LastUpdate, "#last-upd:") + 10)
+                    DAT_LastUpdate = Strings.Left(DAT_LastUpdate, InStr(DAT_LastUpdate, "#") - 1)
 
                     'verify data is changed or no local list
-                    If ((Config_Read("wallpaperslistLastUpdate", "") <> DAT_Total) Or _
+                    If ((Config_Read("wallpaperslistLastUpdate", "") <> DAT_LastUpdate) Or _
                         (File.Exists(FILE_WallpapersList) = False)) Then
                         'data is changed, update local list
                         Call showNotifyMsg(NotifyIcon_MDSW, PRG_Name, "Downloading wallpapers list", 2000)
@@ -464,7 +464,7 @@ Public Class Form_Main
                         ' failed one is retried on the next call.
                         If (RES_Bytes IsNot Nothing) Then
                             'set last update date on config file
-                            Call Config_Save("wallpaperslistLastUpdate", DAT_Total, "", False)
+                            Call Config_Save("wallpaperslistLastUpdate", DAT_LastUpdate, "", False)
                             Call Config_Save("wallpaperslistLastDownload", DAT_CompareDownload, "", False)
                         End If
                     End If
@@ -489,7 +489,7 @@ Public Class Form_Main
 
         'read wallpapers data list file
         Try
-            Data_List = ""
+            Data_Line = ""
             MDSW_Parse_Data_File = False
             'open file
             AUX_StreamReader = New StreamReader(FILE_WallpapersList)
@@ -499,18 +499,18 @@ Public Class Form_Main
             Do While (AUX_StreamReader.EndOfStream = False)
 
                 'read line
-                Data_List = Trim(AUX_StreamReader.ReadLine)
+                Data_Line = Trim(AUX_StreamReader.ReadLine)
 
                 'comprueba si una falsa cabecera comentada a cambiado - Si cambiado -> no tratado
-                If (Data_List = "#mdswallpapers.list#") Then
+                If (Data_Line = "#mdswallpapers.list#") Then
                     ' Lines before this header are ignored.
                     MDSW_Parse_Data_File = True
 
-                ElseIf (Data_List <> "") And _
-                       (Strings.Left(Data_List, 1) <> "#") Then
+                ElseIf (Data_Line <> "") And _
+                       (Strings.Left(Data_Line, 1) <> "#") Then
 
                     If (MDSW_Parse_Data_File = True) Then
-                        Data = Data_List.Split("|"c)
+                        Data = Data_Line.Split("|"c)
                         ' Only "key|sizes" lines count. A duplicate key keeps its first entry, so
                         ' PRV_Wallpapers and PRV_HT_Wallpapers stay parallel and i equals the
                         ' number of unique keys.
@@ -531,12 +531,12 @@ Public Class Form_Main
             Loop
             AUX_StreamReader.Close()
 
-            ' DAT_Total holds a stamp only when the remote update file was read during this call.
-            If (DAT_Total <> "") Then
-                DAT_Total = " ( list updated on " & DAT_Total & " )"
+            ' DAT_LastUpdate holds a stamp only when the remote update file was read during this call.
+            If (DAT_LastUpdate <> "") Then
+                DAT_LastUpdate = " ( list updated on " & DAT_LastUpdate & " )"
             End If
 
-            Label_Total_Imgs.Text = "Total wallpapers available: " & i & DAT_Total
+            Label_Total_Imgs.Text = "Total wallpapers available: " & i & DAT_LastUpdate
             Call showNotifyMsg(NotifyIcon_MDSW, PRG_Name, "Wallpapers list loaded", 500)
 
             Return True
